@@ -1,0 +1,219 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.Linq;
+using System.Web.Mvc;
+using MyWebsite.Models;
+
+namespace MyWebsite.Controllers
+{
+    public class HomeController : Controller
+    {
+
+        public static int bill;
+        public static int items_count;
+  
+        Database1Entities2 c = new Database1Entities2();
+        private List<Cart> ListCart = new List<Cart>();
+
+        public ActionResult index()
+        {
+            return View();
+        }
+
+        public ActionResult Check()
+        {
+            return View();
+        }
+
+        public ActionResult CartPage()
+        {
+            items_count = ListCart.Count();
+            Session["Count"] = items_count;
+            Session["total"] = bill;
+            ViewBag.x = items_count;
+            return View(ListCart);
+        }
+
+        public ActionResult AddCart_Cameras(int id)
+        {
+            if (Session["user"] != null)
+            {
+                try
+                {
+                    Camera ca = c.Cameras.Find(id);
+                    Cart cart = new Cart() { Name = ca.CModel, Price = int.Parse(ca.CPrice), Description = ca.CDescription, Company = ca.CCompany };
+                    ListCart.Add(cart);
+
+                    items_count += ListCart.Count();
+                    Session["Count"] = items_count;
+                    bill += cart.Price;
+                    Session["total"] = bill;
+                }
+                catch(Exception e1)
+                {
+                    return RedirectToAction("LoadCameras", "Camera");
+                }
+            }
+            return RedirectToAction("LoadCameras", "Camera");
+        }
+
+        public ActionResult AddCart_Laptops(int id)
+        {
+            if (Session["user"] != null)
+            {
+                try
+                {
+                    Laptop l = c.Laptops.Find(id);
+                    Cart cart = new Cart() { Name = l.LModel, Price = int.Parse(l.LPrice), Description = l.LDescription, Company = l.LCompany };
+                    ListCart.Add(cart);
+
+                    items_count = ListCart.Count();
+
+                    Session["Count"] = items_count;
+                    bill += cart.Price;
+                    Session["total"] = bill;
+                }
+                catch (Exception e1)
+                {
+                    return RedirectToAction("LoadLaptops", "Laptop");
+                }
+            }
+            return RedirectToAction("LoadLaptops", "Laptop");
+        }
+
+        public ActionResult AddCart_Mobiles(int id)
+        {
+            if (Session["user"] != null)
+            {
+                try
+                {
+                    Mobile m = c.Mobiles.Find(id);
+                    Cart cart = new Cart() { Name = m.MModel, Price = int.Parse(m.MPrice), Description = m.MDescription, Company = m.MCompany };
+                    ListCart.Add(cart);
+                    items_count = ListCart.Count();
+                    Session["Count"] = items_count;
+                    bill += cart.Price;
+                    Session["total"] = bill;
+                }
+                catch (Exception e1)
+                {
+                    return RedirectToAction("LoadMobiles", "Mobile");
+                }
+            }
+            return RedirectToAction("LoadMobiles", "Mobile");
+        }
+
+        public ActionResult contact()
+        {
+            return View();
+        }
+
+        public ActionResult SearchPage()
+        {
+            return View();
+        }
+
+        public JsonResult Result(string lp1, string hp1)
+        {
+            int l = int.Parse(lp1);
+            int h = int.Parse(hp1);
+
+            List<Mobile> m = c.Mobiles.ToList();
+            List<Mobile> m1 = new List<Mobile>();
+            int x;
+            foreach(var a in m)
+            {
+                x = int.Parse(a.MPrice);
+                if(x >= l && x <= h)
+                {
+                    m1.Add(a);
+                }    
+            }
+            return Json(m1,JsonRequestBehavior.AllowGet);
+        }
+
+        public ActionResult SignUp()
+        {
+            return View();
+        }
+
+        public ActionResult Admin()
+        {
+            return View();
+        }
+
+        public ActionResult SignIn()
+        {
+            Session["Count"] = items_count;
+            Session["total"] = bill;
+            return View();
+        }
+
+        public ActionResult SignOut()
+        {
+            Session.Clear();
+            bill = 0;
+            items_count = 0;
+            return RedirectToAction("index");
+        }
+
+        public ActionResult Shipping()
+        {
+            return View();
+        }
+
+        public JsonResult AvailableCheck(string n)
+        {
+            var avail = true;
+            Customer c1 = c.Customers.FirstOrDefault(y => y.CName == n);
+            if (c1 == null)
+            {
+                avail = false;
+            }
+            else if (c1 != null)
+            {
+                avail = true;
+            }
+            return Json(avail, JsonRequestBehavior.AllowGet);
+        }
+
+        public ActionResult Confirm_SignUP_Customer()
+        {
+            string name = Request["n"];
+            string email = Request["e"];
+            string phone = Request["ph"];
+            string address = Request["ad"];
+            string pass = Request["ps"];
+            Customer cust = new Customer() { CName=name,CEmail=email,CPhone=phone,CAddress=address,CPassword=pass};
+            c.Customers.Add(cust);
+            c.SaveChanges();
+            return RedirectToAction("index");
+        }
+
+         public  ActionResult Confirm_SignIN_Customer()
+        {
+            String name = Request["n"];
+            String pass = Request["p"];
+            try
+            {
+
+                Customer cust = c.Customers.First(y => (y.CName == name) && (y.CPassword == pass));
+
+                if (cust != null)
+                {
+                    Session["user"] = name;
+                    return RedirectToAction("index");
+                }
+
+            }
+            catch(Exception e1)
+            {
+                return RedirectToAction("SignIn");
+            }
+            return RedirectToAction("SignIn");
+        }
+
+
+    }
+}

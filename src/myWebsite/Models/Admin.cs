@@ -1,0 +1,11 @@
+using System.Web;
+
+namespace MyWebsite.Models
+{
+    public class Admin
+    {
+        public int Id { get; set; }
+        public string AName { get; set; }
+        public string APassword { get; set; }
+    }
+}
