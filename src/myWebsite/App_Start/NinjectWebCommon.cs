@@ -5,6 +5,10 @@ using Ninject;
 using Ninject.Web.Common;
 using System.Web;
 using MyWebsite.Models;
+using System.Web.Mvc;
+
+[assembly: WebActivator.PreApplicationStartMethod(typeof(MyWebsite.App_Start.NinjectWebCommon), "Start")]
+[assembly: WebActivator.ApplicationShutdownMethod(typeof(MyWebsite.App_Start.NinjectWebCommon), "Stop")]
 
 namespace MyWebsite.App_Start
 {
@@ -33,6 +37,7 @@ namespace MyWebsite.App_Start
                 kernel.Bind<IHttpModule>().To<HttpApplicationInitializationHttpModule>();
 
                 RegisterServices(kernel);
+                DependencyResolver.SetResolver(t => kernel.TryGet(t), t => kernel.GetAll(t));
                 return kernel;
             }
             catch

@@ -52,7 +52,7 @@ namespace MyWebsite.Controllers
             string fileName = System.IO.Path.GetFileName(file.FileName);
 
             obj.Cimage = fileName;
-            file.SaveAs(Server.MapPath("~\\images\\cameras" + fileName));
+            file.SaveAs(Server.MapPath("~/images/cameras" + fileName));
 
 
             camera_interface.SaveCameraToDB(obj);

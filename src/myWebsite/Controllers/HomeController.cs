@@ -14,7 +14,7 @@ namespace MyWebsite.Controllers
         public static int items_count;
   
         Database1Entities2 c = new Database1Entities2();
-        private List<Cart> ListCart = new List<Cart>();
+        private static List<Cart> ListCart = new List<Cart>();
 
         public ActionResult index()
         {
@@ -45,7 +45,7 @@ namespace MyWebsite.Controllers
                     Cart cart = new Cart() { Name = ca.CModel, Price = int.Parse(ca.CPrice), Description = ca.CDescription, Company = ca.CCompany };
                     ListCart.Add(cart);
 
-                    items_count += ListCart.Count();
+                    items_count = ListCart.Count();
                     Session["Count"] = items_count;
                     bill += cart.Price;
                     Session["total"] = bill;
@@ -154,6 +154,7 @@ namespace MyWebsite.Controllers
         {
             Session.Clear();
             bill = 0;
+            ListCart.Clear();
             items_count = 0;
             return RedirectToAction("index");
         }

@@ -61,7 +61,7 @@ public ActionResult ForAdminLoadLaptop()
         string fileName = System.IO.Path.GetFileName(file.FileName);
 
         obj.Limage = fileName;
-        file.SaveAs(Server.MapPath("~\\images\\laptops" + fileName));
+        file.SaveAs(Server.MapPath("~/images/laptops" + fileName));
 
         laptop_interface.SaveLaptopToDB(obj);
         return RedirectToAction("AdminIndex", "Admin");

@@ -54,7 +54,7 @@ namespace MyWebsite.Controllers
             HttpPostedFileBase file = Request.Files[0];
             string fileName = Path.GetFileName(file.FileName);
             obj.Mimage = fileName;
-            file.SaveAs(Server.MapPath("~\\images\\mobiles"+fileName));
+            file.SaveAs(Server.MapPath("~/images/mobiles"+fileName));
             mobile_interface.SaveMobileToDB(obj);
             return RedirectToAction("AdminIndex", "Admin");
             
