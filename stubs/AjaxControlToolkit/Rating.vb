@@ -1,5 +1,5 @@
 ' Stand-in for the AjaxControlToolkit package, which is not served here: only the members that
-' ratings.aspx uses. Rating renders a choice of stars as radio buttons and takes the chosen one back on postback.
+' ratings.aspx uses. Rating renders a choice of five stars as radio buttons and takes the chosen one back on postback.
 Imports System.Collections.Specialized
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
@@ -21,17 +21,8 @@ Public Class Rating
         End Set
     End Property
 
-    Public Property MaxRating As Integer
-        Get
-            Return If(ViewState("MaxRating"), 5)
-        End Get
-        Set(value As Integer)
-            ViewState("MaxRating") = value
-        End Set
-    End Property
-
     Protected Overrides Sub RenderContents(writer As HtmlTextWriter)
-        For i As Integer = 1 To MaxRating
+        For i As Integer = 1 To 5
             writer.Write("<label><input type=""radio"" name=""{0}"" value=""{1}""{2} />&#9733;{1}</label>",
                          UniqueID, i, If(i = CurrentRating, " checked=""checked""", ""))
         Next
