@@ -43,7 +43,7 @@ public class AdminTests
         foreach (var k in Kinds)
         {
             string l = k[1], before = Site.Unique(l), after = Site.Unique(l);
-            int id = Site.Insert($"INSERT INTO {k[0]}s ({l}Model, {l}Price, {l}Description, {l}Company) VALUES (@p0, '1', 'old', 'old')", before);
+            int id = Site.AddItem(k[0] + "s", l, before, 1);
             Assert.Contains(before, c.Get($"/{k[0]}/{l}Update/{id}").Text());
             c.Post($"/Admin/{l}UpdateConfirm", "Id", id.ToString(), l + "Model", after, l + "Price", "2", l + "Description", "new", l + "Company", "new");
             string list = c.Get("/" + k[0] + "/ForAdminLoad" + k[0]).Text();

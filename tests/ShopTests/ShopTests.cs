@@ -3,15 +3,6 @@ using Xunit;
 
 public class ShopTests
 {
-    static int AddMobile(string model, int price) =>
-        Site.Insert("INSERT INTO Mobiles (MModel, MPrice, MDescription, MCompany, Mimage) VALUES (@p0, @p1, 'A phone', 'Nokia', 'x.png')", model, price.ToString());
-
-    static int AddLaptop(string model, int price) =>
-        Site.Insert("INSERT INTO Laptops (LModel, LPrice, LDescription, LCompany, Limage) VALUES (@p0, @p1, 'A laptop', 'Dell', 'x.png')", model, price.ToString());
-
-    static int AddCamera(string model, int price) =>
-        Site.Insert("INSERT INTO Cameras (CModel, CPrice, CDescription, CCompany, Cimage) VALUES (@p0, @p1, 'A camera', 'Canon', 'x.png')", model, price.ToString());
-
     [Fact]
     public void HomePageLinksEveryStartingPage()
     {
@@ -49,9 +40,9 @@ public class ShopTests
     public void ListsShowProductsToSignedInCustomers()
     {
         string mobile = Site.Unique("mob"), laptop = Site.Unique("lap"), camera = Site.Unique("cam");
-        AddMobile(mobile, 100);
-        AddLaptop(laptop, 200);
-        AddCamera(camera, 300);
+        Site.AddItem("Mobiles", "M", mobile, 100);
+        Site.AddItem("Laptops", "L", laptop, 200);
+        Site.AddItem("Cameras", "C", camera, 300);
         var guest = Site.Client();
         Assert.Equal("/Home/index", guest.Get("/Mobile/LoadMobiles").Path());
         Assert.Equal("/Home/index", guest.Get("/Laptop/LoadLaptops").Path());
@@ -65,7 +56,9 @@ public class ShopTests
     public void CartHoldsWhatASignedInCustomerAdds()
     {
         string mobile = Site.Unique("mob"), laptop = Site.Unique("lap"), camera = Site.Unique("cam");
-        int m = AddMobile(mobile, 100), l = AddLaptop(laptop, 20), ca = AddCamera(camera, 3);
+        int m = Site.AddItem("Mobiles", "M", mobile, 100);
+        int l = Site.AddItem("Laptops", "L", laptop, 20);
+        int ca = Site.AddItem("Cameras", "C", camera, 3);
         Site.Client().Get("/Home/SignOut");
         var c = Site.Customer();
         Site.Client().Get("/Home/AddCart_Mobiles/" + m);
@@ -84,9 +77,9 @@ public class ShopTests
     public void ResultFindsMobilesInThePriceRange()
     {
         string low = Site.Unique("mob"), mid = Site.Unique("mob"), high = Site.Unique("mob");
-        AddMobile(low, 5000001);
-        AddMobile(mid, 5000005);
-        AddMobile(high, 5000009);
+        Site.AddItem("Mobiles", "M", low, 5000001);
+        Site.AddItem("Mobiles", "M", mid, 5000005);
+        Site.AddItem("Mobiles", "M", high, 5000009);
         string json = Site.Client().Get("/Home/Result?lp1=5000002&hp1=5000008").Text();
         Assert.DoesNotContain(low, json);
         Assert.Contains(mid, json);
@@ -97,7 +90,9 @@ public class ShopTests
     public void DetailsPagesShowTheirItem()
     {
         string mobile = Site.Unique("mob"), laptop = Site.Unique("lap"), camera = Site.Unique("cam");
-        int m = AddMobile(mobile, 100), l = AddLaptop(laptop, 200), ca = AddCamera(camera, 300);
+        int m = Site.AddItem("Mobiles", "M", mobile, 100);
+        int l = Site.AddItem("Laptops", "L", laptop, 200);
+        int ca = Site.AddItem("Cameras", "C", camera, 300);
         var c = Site.Client();
         Assert.Contains(mobile, c.Get("/Mobile/MDetails/" + m).Text());
         Assert.Contains(laptop, c.Get("/Laptop/LDetails/" + l).Text());

@@ -44,6 +44,11 @@ static class Site
         }
     }
 
+    // A product row in Mobiles, Laptops or Cameras, whose fields begin with M, L or C; returns its Id.
+    public static int AddItem(string table, string letter, string model, int price) =>
+        Insert($"INSERT INTO {table} ({letter}Model, {letter}Price, {letter}Description, {letter}Company, {letter}image) VALUES (@p0, @p1, 'old', 'old', 'x.png')",
+            model, price.ToString());
+
     // A new customer, signed up and signed in through the site.
     public static HttpClient Customer()
     {
