@@ -1,4 +1,5 @@
 using System;
+using MySql.Data.MySqlClient;
 using Xunit;
 
 public class ShopTests
@@ -19,6 +20,7 @@ public class ShopTests
         var c = Site.Client();
         string name = Site.Unique("cust");
         Assert.Equal("/Home/index", c.Post("/Home/Confirm_SignUP_Customer", "n", name, "e", "a@b.c", "ph", "1", "ad", "street", "ps", "pw").Path());
+        Assert.NotEqual("pw", MySqlHelper.ExecuteScalar(Site.Db, "SELECT CPassword FROM Customers WHERE CName = @n", new MySqlParameter("@n", name)));
         Assert.Equal("/Home/SignIn", c.Post("/Home/Confirm_SignIN_Customer", "n", name, "p", "wrong").Path());
         Assert.Equal("/Home/index", c.Post("/Home/Confirm_SignIN_Customer", "n", name, "p", "pw").Path());
         Assert.Equal("/Mobile/LoadMobiles", c.Get("/Mobile/LoadMobiles").Path());
@@ -59,11 +61,12 @@ public class ShopTests
         int m = Site.AddItem("Mobiles", "M", mobile, 100);
         int l = Site.AddItem("Laptops", "L", laptop, 20);
         int ca = Site.AddItem("Cameras", "C", camera, 3);
-        Site.Client().Get("/Home/SignOut");
         var c = Site.Customer();
+        var other = Site.Customer();
         Site.Client().Get("/Home/AddCart_Mobiles/" + m);
         c.Get("/Home/AddCart_Mobiles/" + m);
         c.Get("/Home/AddCart_Laptops/" + l);
+        other.Get("/Home/AddCart_Laptops/" + l);
         c.Get("/Home/AddCart_Cameras/" + ca);
         string cart = c.Get("/Home/CartPage").Text();
         Assert.Contains(mobile, cart);
@@ -71,6 +74,7 @@ public class ShopTests
         Assert.Contains(camera, cart);
         Assert.Contains("Items: 3", cart);
         Assert.Contains("Total: 123", cart);
+        Assert.Contains("Items: 1", other.Get("/Home/CartPage").Text());
     }
 
     [Fact]

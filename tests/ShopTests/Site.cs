@@ -10,6 +10,7 @@ using Xunit;
 // The started site, as a browser sees it, and the shop's database for the tests' own rows.
 static class Site
 {
+    public const string Db = "server=localhost;database=shop;uid=shop;pwd=shop";
     static readonly string Url = Environment.GetEnvironmentVariable("SITE_URL") ?? "http://127.0.0.1:8080";
 
     public static HttpClient Client() =>
@@ -34,7 +35,7 @@ static class Site
     // Runs one insert with @p0, @p1, ... and returns the new row's Id.
     public static int Insert(string sql, params object[] values)
     {
-        using (var db = new MySqlConnection("server=localhost;database=shop;uid=shop;pwd=shop"))
+        using (var db = new MySqlConnection(Db))
         {
             db.Open();
             var cmd = new MySqlCommand(sql, db);
@@ -56,6 +57,16 @@ static class Site
         string name = Unique("cust");
         c.Post("/Home/Confirm_SignUP_Customer", "n", name, "e", "a@b.c", "ph", "1", "ad", "street", "ps", "pw");
         Assert.Equal("/Home/index", c.Post("/Home/Confirm_SignIN_Customer", "n", name, "p", "pw").Path());
+        return c;
+    }
+
+    // A new admin, signed in through the site.
+    public static HttpClient Admin()
+    {
+        var c = Client();
+        string name = Unique("admin");
+        Insert("INSERT INTO Admins (AName, APassword) VALUES (@p0, @p1)", name, "secret");
+        Assert.Contains("Admin panel", c.Post("/Admin/AdminCheck", "AName", name, "APassword", "secret").Text());
         return c;
     }
 }

@@ -10,8 +10,11 @@ Public Class WebFormsTests
         Return Regex.Match(page, "name=""" & name & """[^>]*value=""([^""]*)""").Groups(1).Value
     End Function
 
-    <Fact>
-    Public Sub UploadSavesThePicture()
+    ' The site's pictures folder, on this machine, seen from the tests' build folder.
+    Shared ReadOnly Pictures As String = IO.Path.Combine(AppContext.BaseDirectory, "../../../../../src/myWebsite/pictures")
+
+    ' Posts the upload form with a picture under the file name; returns the files that this adds to the pictures folder.
+    Shared Function Upload(file As String, picture As Byte()) As String()
         Dim page = Site.GetStringAsync("/uploadPage.aspx").Result
         Dim fields = {"tb_Make", "tb_Model", "tb_Category", "tb_BriefDescrip", "tb_Description"}
         For Each id In fields.Concat({"rbl_Difficulty", "f_Picture", "btn_Submit"})
@@ -26,11 +29,20 @@ Public Class WebFormsTests
         Next
         form.Add(New StringContent("Easy"), "ctl00$MainContent$rbl_Difficulty")
         form.Add(New StringContent("Submit"), "ctl00$MainContent$btn_Submit")
-        Dim picture As Byte() = {137, 80, 78, 71, 4, 5, 6}
-        Dim file = Guid.NewGuid().ToString("N") & ".png"
         form.Add(New ByteArrayContent(picture), "ctl00$MainContent$f_Picture", file)
+        Dim before = IO.Directory.GetFiles(Pictures)
         Site.PostAsync("/uploadPage.aspx", form).Wait()
-        Assert.Equal(picture, Site.GetByteArrayAsync("/pictures/" & file).Result)
+        Return IO.Directory.GetFiles(Pictures).Except(before).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub UploadKeepsEachPictureUnderANewName()
+        Dim first As Byte() = {137, 80, 78, 71, 4, 5, 6}, second As Byte() = {137, 80, 78, 71, 7, 8, 9}
+        Dim added = Upload("photo.png", first).Concat(Upload("photo.png", second)).ToArray()
+        Assert.Equal(2, added.Length)
+        Assert.Equal(first, Site.GetByteArrayAsync("/pictures/" & IO.Path.GetFileName(added(0))).Result)
+        Assert.Equal(second, Site.GetByteArrayAsync("/pictures/" & IO.Path.GetFileName(added(1))).Result)
+        Assert.Empty(Upload("photo.aspx", first))
     End Sub
 
     <Fact>

@@ -22,6 +22,7 @@ namespace MyWebsite.Controllers
                 Admin a = c2.Admins.First(y => y.AName == ad.AName && y.APassword == ad.APassword);
                 if (a != null)
                 {
+                    Session["admin"] = a.AName;
                     return View();
                 }
                 else
@@ -49,12 +50,19 @@ namespace MyWebsite.Controllers
 
         public ActionResult SignOut()
         {
+            Session.Remove("admin");
             return RedirectToAction("index", "Home");
         }
 
         public ActionResult AddAdmin()
         {
             return RedirectToAction("AdminIndex", "Admin");
+        }
+
+        // Whether an uploaded file's name is that of a picture, the only kind of file that the item pages keep.
+        internal static bool IsPicture(string fileName)
+        {
+            return new[] { ".jpg", ".jpeg", ".png", ".gif", ".bmp", ".webp" }.Contains(System.IO.Path.GetExtension(fileName).ToLower());
         }
 
         public ActionResult AddLaptops()
@@ -64,6 +72,7 @@ namespace MyWebsite.Controllers
 
         public ActionResult CUpdateConfirm(Camera a)
         {
+            if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
             int id = a.Id;
             Camera a2 = c2.Cameras.Find(id);
             a2.CModel = a.CModel;
@@ -77,6 +86,7 @@ namespace MyWebsite.Controllers
 
         public ActionResult LUpdateConfirm(Laptop a)
         {
+            if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
             int id = a.Id;
             Laptop a2 = c2.Laptops.Find(id);
             a2.LModel = a.LModel;
@@ -90,6 +100,7 @@ namespace MyWebsite.Controllers
 
         public ActionResult MUpdateConfirm(Mobile a)
         {
+            if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
             int id = a.Id;
             Mobile a2 = c2.Mobiles.Find(id);
             a2.MModel = a.MModel;

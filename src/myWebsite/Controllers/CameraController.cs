@@ -41,15 +41,18 @@ namespace MyWebsite.Controllers
 
         public ActionResult CDelete(int id)
         {
+            if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
             camera_interface.DeleteCameraFromDB(id);
             return RedirectToAction("AdminIndex", "Admin");
         }
 
         public ActionResult ConfirmCameras(Camera obj)
         {
+            if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
             System.Web.HttpPostedFileBase file = Request.Files[0];
 
             string fileName = System.IO.Path.GetFileName(file.FileName);
+            if (!AdminController.IsPicture(fileName)) return RedirectToAction("AddCameras", "Admin");
 
             obj.Cimage = fileName;
             file.SaveAs(Server.MapPath("~/images/cameras" + fileName));

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
 using System.Linq;
+using System.Security.Cryptography;
 using System.Web.Mvc;
 using MyWebsite.Models;
 
@@ -10,11 +11,12 @@ namespace MyWebsite.Controllers
     public class HomeController : Controller
     {
 
-        public static int bill;
-        public static int items_count;
+        // Each visitor's bill, count and cart, kept in the visitor's session.
+        public int bill { get { return (int)(Session["total"] ?? 0); } set { Session["total"] = value; } }
+        public int items_count { get { return (int)(Session["Count"] ?? 0); } set { Session["Count"] = value; } }
   
         Database1Entities2 c = new Database1Entities2();
-        private static List<Cart> ListCart = new List<Cart>();
+        private List<Cart> ListCart { get { return (List<Cart>)(Session["cart"] ?? (Session["cart"] = new List<Cart>())); } }
 
         public ActionResult index()
         {
@@ -154,7 +156,6 @@ namespace MyWebsite.Controllers
         {
             Session.Clear();
             bill = 0;
-            ListCart.Clear();
             items_count = 0;
             return RedirectToAction("index");
         }
@@ -186,7 +187,7 @@ namespace MyWebsite.Controllers
             string phone = Request["ph"];
             string address = Request["ad"];
             string pass = Request["ps"];
-            Customer cust = new Customer() { CName=name,CEmail=email,CPhone=phone,CAddress=address,CPassword=pass};
+            Customer cust = new Customer() { CName=name,CEmail=email,CPhone=phone,CAddress=address,CPassword=HashPassword(pass)};
             c.Customers.Add(cust);
             c.SaveChanges();
             return RedirectToAction("index");
@@ -199,7 +200,7 @@ namespace MyWebsite.Controllers
             try
             {
 
-                Customer cust = c.Customers.First(y => (y.CName == name) && (y.CPassword == pass));
+                Customer cust = c.Customers.Where(y => y.CName == name).AsEnumerable().First(y => y.CPassword == HashPassword(pass, y.CPassword));
 
                 if (cust != null)
                 {
@@ -215,6 +216,12 @@ namespace MyWebsite.Controllers
             return RedirectToAction("SignIn");
         }
 
+        // A salted PBKDF2 hash of the password as "salt:hash" in Base64: with a new salt, or with the salt of a stored hash.
+        static string HashPassword(string pass, string stored = null)
+        {
+            var kdf = stored == null ? new Rfc2898DeriveBytes(pass, 16, 10000) : new Rfc2898DeriveBytes(pass, Convert.FromBase64String(stored.Split(':')[0]), 10000);
+            return Convert.ToBase64String(kdf.Salt) + ":" + Convert.ToBase64String(kdf.GetBytes(32));
+        }
 
     }
 }

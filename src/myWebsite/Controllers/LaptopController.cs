@@ -50,15 +50,18 @@ public ActionResult ForAdminLoadLaptop()
 
     public ActionResult LDelete(int id)
     {
+        if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
         laptop_interface.DeleteLaptopFromDB(id);
         return RedirectToAction("AdminIndex", "Admin");
     }
 
     public ActionResult ConfirmLaptops(Laptop obj)
     {
+        if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
         System.Web.HttpPostedFileBase file = Request.Files[0];
 
         string fileName = System.IO.Path.GetFileName(file.FileName);
+        if (!AdminController.IsPicture(fileName)) return RedirectToAction("AddLaptops", "Admin");
 
         obj.Limage = fileName;
         file.SaveAs(Server.MapPath("~/images/laptops" + fileName));

@@ -38,6 +38,7 @@ namespace MyWebsite.Controllers
 
         public ActionResult MDelete(int id)
         {
+            if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
             mobile_interface.DeleteMobileFromDB(id);
             return RedirectToAction("AdminIndex", "Admin");
         }
@@ -51,8 +52,10 @@ namespace MyWebsite.Controllers
 
         public ActionResult ConfirmMobiles(Mobile obj)
         {
+            if (Session["admin"] == null) return RedirectToAction("AdminIndex", "Admin");
             HttpPostedFileBase file = Request.Files[0];
             string fileName = Path.GetFileName(file.FileName);
+            if (!AdminController.IsPicture(fileName)) return RedirectToAction("AddMobiles", "Admin");
             obj.Mimage = fileName;
             file.SaveAs(Server.MapPath("~/images/mobiles"+fileName));
             mobile_interface.SaveMobileToDB(obj);
