@@ -68,8 +68,9 @@ public class AdminTests
             guest.Get($"/{k[0]}/{l}Delete/{id}");
             Assert.Contains(before, c.Get(list).Text());
             Update(c);
-            Assert.DoesNotContain(before, c.Get(list).Text());
-            Assert.Contains(after + ", new, 2", c.Get(list).Text());
+            string updated = c.Get(list).Text();
+            Assert.DoesNotContain(before, updated);
+            Assert.Contains(after + ", new, 2", updated);
             c.Get($"/{k[0]}/{l}Delete/{id}");
             Assert.DoesNotContain(after, c.Get(list).Text());
         }
