@@ -28,8 +28,7 @@ namespace MyWebsite.Controllers
 
         public ActionResult CDetails(int id)
         {
-            Camera ca = new Camera();
-            ca = c.Cameras.Find(id);
+            Camera ca = c.Cameras.Find(id);
             return View(ca);
         }
 

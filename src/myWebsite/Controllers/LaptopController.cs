@@ -37,8 +37,7 @@ public ActionResult ForAdminLoadLaptop()
 
     public ActionResult LDetails(int id)
     {
-        Laptop l = new Laptop();
-        l = c.Laptops.Find(id);
+        Laptop l = c.Laptops.Find(id);
         return View(l);
     }
 

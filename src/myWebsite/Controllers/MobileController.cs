@@ -31,8 +31,7 @@ namespace MyWebsite.Controllers
         }
         public ActionResult MDetails(int id)
         {
-            Mobile m = new Mobile();
-            m = c.Mobiles.Find(id);
+            Mobile m = c.Mobiles.Find(id);
             return View(m);
         }
 
@@ -45,8 +44,7 @@ namespace MyWebsite.Controllers
 
         public ActionResult MUpdate(int id)
         {
-             Mobile m = new Mobile();
-            m = c.Mobiles.Find(id);
+             Mobile m = c.Mobiles.Find(id);
             return View(m);
         }
 

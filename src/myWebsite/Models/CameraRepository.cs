@@ -17,8 +17,7 @@ namespace MyWebsite.Models
         {
             using (Database1Entities2 c = new Database1Entities2())
             {
-                Camera m = new Camera();
-                m = c.Cameras.Find(i);
+                Camera m = c.Cameras.Find(i);
                 c.Cameras.Remove(m);
                 c.SaveChanges();
             }

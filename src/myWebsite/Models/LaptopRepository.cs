@@ -17,8 +17,7 @@ namespace MyWebsite.Models
         {
             using (Database1Entities2 c = new Database1Entities2())
             {
-                Laptop m = new Laptop();
-                m = c.Laptops.Find(i);
+                Laptop m = c.Laptops.Find(i);
                 c.Laptops.Remove(m);
                 c.SaveChanges();
             }

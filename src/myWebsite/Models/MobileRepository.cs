@@ -17,8 +17,7 @@ namespace MyWebsite.Models
         {
             using (Database1Entities2 c = new Database1Entities2())
             {
-                Mobile m = new Mobile();
-                m = c.Mobiles.Find(i);
+                Mobile m = c.Mobiles.Find(i);
                 c.Mobiles.Remove(m);
                 c.SaveChanges();
             }
