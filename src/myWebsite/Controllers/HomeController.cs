@@ -31,7 +31,6 @@ namespace MyWebsite.Controllers
         public ActionResult CartPage()
         {
             items_count = ListCart.Count();
-            Session["Count"] = items_count;
             Session["total"] = bill;
             ViewBag.x = items_count;
             return View(ListCart);
@@ -48,9 +47,7 @@ namespace MyWebsite.Controllers
                     ListCart.Add(cart);
 
                     items_count = ListCart.Count();
-                    Session["Count"] = items_count;
                     bill += cart.Price;
-                    Session["total"] = bill;
                 }
                 catch(Exception e1)
                 {
@@ -72,9 +69,7 @@ namespace MyWebsite.Controllers
 
                     items_count = ListCart.Count();
 
-                    Session["Count"] = items_count;
                     bill += cart.Price;
-                    Session["total"] = bill;
                 }
                 catch (Exception e1)
                 {
@@ -94,9 +89,7 @@ namespace MyWebsite.Controllers
                     Cart cart = new Cart() { Name = m.MModel, Price = int.Parse(m.MPrice), Description = m.MDescription, Company = m.MCompany };
                     ListCart.Add(cart);
                     items_count = ListCart.Count();
-                    Session["Count"] = items_count;
                     bill += cart.Price;
-                    Session["total"] = bill;
                 }
                 catch (Exception e1)
                 {
